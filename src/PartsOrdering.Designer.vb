@@ -28,6 +28,7 @@ Partial Class PartsOrdering
         Me.opt2K = New System.Windows.Forms.RadioButton
         Me.opt1K = New System.Windows.Forms.RadioButton
         Me.Label1 = New System.Windows.Forms.Label
+        Me.lnkRaiseEvent = New System.Windows.Forms.LinkLabel
         Me.GroupBox1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -81,12 +82,18 @@ Partial Class PartsOrdering
         resources.ApplyResources(Me.Label1, "Label1")
         Me.Label1.Name = "Label1"
         '
+        'lnkRaiseEvent
+        '
+        resources.ApplyResources(Me.lnkRaiseEvent, "lnkRaiseEvent")
+        Me.lnkRaiseEvent.Name = "lnkRaiseEvent"
+        '
         'PartsOrdering
         '
         resources.ApplyResources(Me, "$this")
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.SystemColors.Control
         Me.ControlBox = False
+        Me.Controls.Add(Me.lnkRaiseEvent)
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.GroupBox1)
         Me.Controls.Add(Me.cmdInchide)
@@ -108,4 +115,5 @@ Partial Class PartsOrdering
     Friend WithEvents opt2K As System.Windows.Forms.RadioButton
     Friend WithEvents opt1K As System.Windows.Forms.RadioButton
     Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lnkRaiseEvent As System.Windows.Forms.LinkLabel
 End Class

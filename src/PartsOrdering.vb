@@ -28,6 +28,9 @@ Partial Public Class PartsOrdering
 
     <InteropFormMethod()> _
     Overloads Sub ReverseBackgroundColors()
+        Dim culoareFundal As System.Drawing.Color = Me.BackColor
+        Me.BackColor = Me.ForeColor
+        Me.ForeColor = culoareFundal
     End Sub
 
     <InteropFormProperty()> _
@@ -53,7 +56,7 @@ Partial Public Class PartsOrdering
     <InteropFormEvent()> _
     Public Event SampleEvent(ByVal sampleEventText As String)
 
-    Private Sub lnkRaiseEvent_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub lnkRaiseEvent_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkRaiseEvent.LinkClicked
         RaiseEvent SampleEvent(String.Format(My.Resources.SampleEventText, "Hello"))
     End Sub
 

@@ -38,6 +38,11 @@ Namespace Interop
             End Set
         End Property
 
+        Public Overridable Sub ReverseBackgroundColors()
+            Dim castFormInstance As ExportPartsFPO.PartsOrdering = FormInstance
+            castFormInstance.ReverseBackgroundColors()
+        End Sub
+
         ''' <summary>
         ''' The new form replaces the old one, so IdCA or FolderPath set before this call are lost.
         ''' The old instance is unregistered before the new one is registered.
@@ -61,7 +66,7 @@ Namespace Interop
             RaiseEvent SampleEvent(sampleEventText)
         End Sub
 
-        Public Event SampleEvent As ExportPartsFPO.PartsOrdering.SampleEventHandler
+        Public Event SampleEvent As ExportPartsFPO.PartsOrdering.SampleEventEventHandler
 
     End Class
 
