@@ -76,13 +76,15 @@ Partial Public Class PartsOrdering
     End Sub
 
     ''' <summary>
-    ''' Quotes are doubled and line breaks dropped so a value stays on one line. CRLF is replaced
-    ''' before lone CR, so "a" &amp; vbCrLf &amp; "b" becomes "a b" with one space, not two.
+    ''' Quotes are doubled and line breaks become spaces so a value stays on one line; a value with a
+    ''' semicolon or a quote is enclosed in quotes. CRLF is replaced before lone CR, so
+    ''' "a" &amp; vbCrLf &amp; "b" becomes "a b" with one space, not two.
     ''' </summary>
     Private Function CleanCSVString(ByVal Input As String) As String
         'Change " to ""
         'Change line breaks to spaces.
-        Dim Result As String = Input.Replace("""", """""").Replace(vbCrLf, " ").Replace(vbCr, " ").Replace(vbLf, "")
+        Dim Result As String = Input.Replace("""", """""").Replace(vbCrLf, " ").Replace(vbCr, " ").Replace(vbLf, " ")
+        If Result.Contains(";") OrElse Result.Contains("""") Then Result = """" & Result & """"
         Return Result
     End Function
     Private Function PartsOrderingCSV() As Boolean
@@ -111,7 +113,7 @@ Partial Public Class PartsOrdering
             Dim reader As SqlDataReader = comm.ExecuteReader()
             ' Fixed file name, overwritten on every export.
             TextFileName = mvarFolderPath & "\FPO_Order.csv"
-            If TextFileName <> "" Then
+            If mvarFolderPath <> "" Then
                 fs = My.Computer.FileSystem.OpenTextFileWriter(TextFileName, False)   'False pt suprascriere
                 ' The header lists every column returned, but rows write only these eight, in this
                 ' order, so the procedure must return exactly these columns in this order for them
@@ -149,6 +151,10 @@ Partial Public Class PartsOrdering
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             ' Reset because the closes after isOK was set can still throw.
             isOK = False
+        Finally
+            If fs IsNot Nothing Then fs.Close()
+            cnnSource.Close()
+            prc.Dispose()
         End Try
 
         Return isOK

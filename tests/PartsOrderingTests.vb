@@ -80,7 +80,7 @@ Public Class PartsOrderingTests
     Public Sub Export1KScrieRandurileComenziiSiInchide()
         Assert.Equal({"Order Type;Customer Code;Order Ref;FINIS;Quantity;BinLoc;Info;VIN;",
                       "S;RO0457;CA1001;1234567;2;A-01-03;Filtru ulei;WF0XXXGCDX1234567;",
-                      "S;RO0457;CA1001;7654321;1;B-02-11;Garnitura """"chiulasa"""";WF0XXXGCDX1234567;"},
+                      "S;RO0457;CA1001;7654321;1;B-02-11;""Garnitura """"chiulasa""""; set complet"";WF0XXXGCDX1234567;"},
                      Exporta("opt1K", FolderNou()))
     End Sub
 
