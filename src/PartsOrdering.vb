@@ -61,12 +61,6 @@ Partial Public Class PartsOrdering
     End Sub
 
     Private Sub btnFisierCSV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFisierCSV.Click
-        Dim mvID As Integer
-        If IdOrder = 0 Then
-            mvID = 0
-        Else
-            mvID = IdOrder
-        End If
         ' The dialog stays open on failure so the user can retry or pick another variant.
         If PartsOrderingCSV() Then
             Me.Close()
@@ -90,11 +84,11 @@ Partial Public Class PartsOrdering
     Private Function PartsOrderingCSV() As Boolean
         Dim isOK As Boolean = False
         Dim cnnSource As New SqlClient.SqlConnection(connStr)
-        Dim csfFirldHeader, SQLSelect, TextFileName As String
+        Dim csvFieldHeader, SQLSelect, TextFileName As String
         SQLSelect = ""
         TextFileName = ""
         Dim fs As StreamWriter = Nothing
-        csfFirldHeader = ""
+        csvFieldHeader = ""
 
         Dim prc As New Process
 
@@ -119,9 +113,9 @@ Partial Public Class PartsOrdering
                 ' order, so the procedure must return exactly these columns in this order for them
                 ' to line up.
                 For i As Integer = 0 To reader.FieldCount - 1
-                    csfFirldHeader = csfFirldHeader & CleanCSVString(reader.GetName(i)) & ";"
+                    csvFieldHeader = csvFieldHeader & CleanCSVString(reader.GetName(i)) & ";"
                 Next
-                fs.WriteLine(csfFirldHeader)
+                fs.WriteLine(csvFieldHeader)
                 While reader.Read()
                     fs.WriteLine(CleanCSVString(reader("Order Type").ToString) & ";" & _
                     CleanCSVString(reader("Customer Code").ToString) & ";" & _
